@@ -120,6 +120,7 @@ Partial Class frmmain
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
         Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
         Me.Name = "frmmain"
+        Me.ShowInTaskbar = False
         Me.Text = "Form1"
         Me.mnu.ResumeLayout(False)
         Me.ResumeLayout(False)
