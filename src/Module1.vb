@@ -929,8 +929,8 @@ ext:    Return ""
             Try
                 valup(0) = Val(NoDriveAutoRunMachine.GetValue("NoDriveAutoRun", ""))
                 valup(1) = Val(NoDriveAutoRunMachine.GetValue("NoDriveTypeAutoRun", ""))
-                valup(2) = Val(NoDriveAutoRunMachine.GetValue("NoDriveAutoRun", ""))
-                valup(3) = Val(NoDriveAutoRunMachine.GetValue("NoDriveTypeAutoRun", ""))
+                valup(2) = Val(NoDriveAutoRunUser.GetValue("NoDriveAutoRun", ""))
+                valup(3) = Val(NoDriveAutoRunUser.GetValue("NoDriveTypeAutoRun", ""))
                 If CBool(valup(0)) Or CBool(valup(1)) Or CBool(valup(2)) Or CBool(valup(3)) Then
                     Return False
                 Else

@@ -62,9 +62,9 @@ Public Class frmdialog
             End Try
             If chkunhide.Checked Then
                 Try
-                    ' Keeps the first Length - GetExtensionLength + 1 characters, e.g. 11 and 4
-                    ' give the first 8. Errors are ignored because that path may not exist.
-                    SetAttr(sLeft(ls.Text, (ls.Text.Length - GetExtensionLength(ls.Text)) + 1), vbNormal)
+                    ' Drops the extension and its dot, e.g. "E:\Photos.exe" gives "E:\Photos", the
+                    ' item the copy imitated. Errors are ignored because that path may not exist.
+                    SetAttr(sLeft(ls.Text, ls.Text.Length - GetExtensionLength(ls.Text) - 1), vbNormal)
                 Catch
                 Finally
                 End Try
@@ -115,7 +115,7 @@ Public Class frmdialog
             End Try
             If chkunhide.Checked Then
                 Try
-                    SetAttr(sLeft(ls.Text, (ls.Text.Length - GetExtensionLength(ls.Text)) + 1), vbNormal)
+                    SetAttr(sLeft(ls.Text, ls.Text.Length - GetExtensionLength(ls.Text) - 1), vbNormal)
                 Catch
                 Finally
                 End Try

@@ -111,7 +111,7 @@ Public Class frmoption
 
     End Sub
 
-    Private Sub chkdisable_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub chkdisable_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkdisable.CheckedChanged
         Dim Status As Boolean = chkdisable.Checked
 
         If IsAdmin() Then
