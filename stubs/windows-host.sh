@@ -1,9 +1,13 @@
 #!/usr/bin/env bash
-# Stand-in for the Windows host, not part of the program. Mono's registry starts empty, while every
-# Windows machine has the keys that frmmain reads at start: this seeds them as a new Windows has
-# them (HKLM in MONO_REGISTRY_PATH or Mono's machine store, HKCU under $HOME/.mono), never
-# overwriting a value already there. It also stands in for an administrator account: a Unix group
-# named Administrators holding the user, for My.User.IsInRole("Administrators").
+# Stand-in for the Windows host, not part of the program. Usage: windows-host.sh [folder of InfBlocker.exe]
+# - Mono's registry starts empty, while every Windows machine has the keys that frmmain reads at
+#   start: they are seeded as a new Windows has them (HKLM in MONO_REGISTRY_PATH or Mono's machine
+#   store, HKCU under $HOME/.mono), never overwriting a value already there.
+# - The administrator account: a Unix group named Administrators holding the user, for
+#   My.User.IsInRole("Administrators").
+# - Windows names the running program's process InfBlocker; Mono names another process after its
+#   executable, so a copy of the mono launcher named InfBlocker is put beside InfBlocker.exe and
+#   the program is started through it (the second-copy check compares process names).
 set -e
 hklm=${MONO_REGISTRY_PATH:-/etc/mono/registry}/LocalMachine
 hkcu=$HOME/.mono/registry/CurrentUser
@@ -14,3 +18,7 @@ mkdir -p "$hkcu/$explorer" "$hklm/$explorer" "$hklm/software/microsoft/windows/c
 [ -f "$usbstor/values.xml" ] || printf '<values>\n<value name="Start"\ntype="int">3</value>\n</values>\n' > "$usbstor/values.xml"
 getent group Administrators > /dev/null || groupadd Administrators
 id -nG "$(id -un)" | grep -qw Administrators || usermod -aG Administrators "$(id -un)"
+if [ -n "$1" ]; then
+    mono=$(readlink -f "$(command -v mono)")
+    ln -f "$mono" "$1/InfBlocker" 2> /dev/null || cp "$mono" "$1/InfBlocker"
+fi
