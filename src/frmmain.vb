@@ -8,6 +8,7 @@ Public Class frmmain
     Private Sub frmmain_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         jLog("InfBlocker is Shutting Down...")
         jLog("*******Session End********")
+        Tray.Visible = False
 
     End Sub
 

@@ -16,7 +16,7 @@ Public Class ProgramCollection
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        InfBlocker.My.MyProject.Forms.frmmain = Nothing
+        Quit()
     End Sub
 End Class
 
@@ -42,10 +42,19 @@ Module Host
     End Function
 
     ''' <summary>
+    ''' Closes the main form as Exit does: Mono's NotifyIcon is not disposed with the form's
+    ''' components, so only FormClosed takes the tray icon down.
+    ''' </summary>
+    Sub Quit()
+        Main.Close()
+        InfBlocker.My.MyProject.Forms.frmmain = Nothing
+    End Sub
+
+    ''' <summary>
     ''' Starts the program afresh: a new main form is created and loaded.
     ''' </summary>
     Function Start() As frmmain
-        InfBlocker.My.MyProject.Forms.frmmain = Nothing
+        Quit()
         Main.Show()
         Return Main()
     End Function

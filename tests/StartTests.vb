@@ -67,12 +67,14 @@ Public Class StartTests
     End Function
 
     ''' <summary>
-    ''' Job 15: Exit closes the program, whose session ends with its closing log lines.
+    ''' Job 15: Exit closes the program, whose session ends with its closing log lines, and takes its
+    ''' tray icon down while the display is still there.
     ''' </summary>
     <Fact>
     Public Sub ExitEndsTheSession()
         Dim Main As frmmain = Start()
         Assert.Contains("*******Session End********", Logged(Sub() Main.QuitToolStripMenuItem.PerformClick()))
         Assert.True(Main.IsDisposed)
+        Assert.False(Main.Tray.Visible)
     End Sub
 End Class
