@@ -21,6 +21,7 @@ Module Immunity
 
         ' A file named Autorun.inf would make MkDir fail, so it is deleted first.
         If DataExists(Fi) = True And IsDir(Fi) = False Then
+            SetAttr(Fi, vbNormal)
             My.Computer.FileSystem.DeleteFile(Fi)
         End If
 
@@ -43,13 +44,13 @@ Module Immunity
         ' Only the length is checked, so any 13-character content passes.
         SigFile = ValidSigFile(Fi)
         If SigFile = False Then
-            result = MsgBox("The SIG file has been modified." + vbCrLf + "InfBlocker may not be able to DE-Immunize it" + vbCrLf + "Do you still want to give a try?" + vbCrLf + "Success isn't guranteed", vbQuestion + MsgBoxStyle.YesNo + vbCritical)
+            result = MsgBox("The SIG file has been modified." + vbCrLf + "InfBlocker may not be able to DE-Immunize it" + vbCrLf + "Do you still want to give a try?" + vbCrLf + "Success isn't guranteed", vbQuestion + MsgBoxStyle.YesNo)
             If result = MsgBoxResult.Yes Then
-                DeleteImmunity(Dl)
+                CancelImmunization = DeleteImmunity(Dl)
             End If
             Exit Function
         End If
-        DeleteImmunity(Dl)
+        CancelImmunization = DeleteImmunity(Dl)
 
     End Function
 

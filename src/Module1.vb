@@ -316,6 +316,7 @@ Module Module1
             Catch
                 jLog("Error Occured: " & Err.Description)
             End Try
+            Key.Close()
         Catch
             jLog("Registry Access Error: " & Err.Description)
         End Try
@@ -402,15 +403,17 @@ Module Module1
     End Function
 
     ''' <summary>
-    ''' Only the HKCU NoDriveTypeAutorun value is checked; an absent value reads as "0" and so
-    ''' counts as a first run.
+    ''' Only the HKCU NoDriveTypeAutorun value is checked; an absent key counts as a first run, and
+    ''' an absent value reads as "0" and so counts too.
     ''' </summary>
     Public Function FirstRun() As Boolean
         Dim NoDriveAutoRunMachine As RegistryKey = Registry.CurrentUser.OpenSubKey( _
-        "SOFTWARE\Microsoft\Windows\CurrentVersion\Policies\Explorer", True)
+        "SOFTWARE\Microsoft\Windows\CurrentVersion\Policies\Explorer", False)
         Dim valut As Object
+        If NoDriveAutoRunMachine Is Nothing Then Return True
 
         valut = NoDriveAutoRunMachine.GetValue("NoDriveTypeAutorun", "0")
+        NoDriveAutoRunMachine.Close()
         If valut <> 255 Then
             Return True
         Else
@@ -455,7 +458,7 @@ Module Module1
         With xDrive
             ocount = .Count
             Try
-                For i = 1 To ocount
+                For i = ocount To 1 Step -1
                     If Not My.Computer.FileSystem.DirectoryExists(.Item(i).ToString) Then
                         UnlockFile(.Item(i).ToString, CharIndex(sLeft(.Item(i).ToString, 1)))
                         Try
@@ -517,9 +520,9 @@ Module Module1
                 For Each workingFile In My.Computer.FileSystem.GetFiles(drive, FileIO.SearchOption.SearchAllSubDirectories, "autorun.*")
                     If GetExtension(workingFile) = "inf" Then
                         Bin.Add(workingFile)
-                        ' LocateBinary cannot read a file this program holds, so the lock is
-                        ' dropped for the read and taken again afterwards.
-                        If IsFileLock(workingFile) Then
+                        ' LocateBinary cannot read the root autorun.inf that LookAutorun holds, so
+                        ' that lock is dropped for the read and taken again afterwards.
+                        If IsFileLock(workingFile) And String.Compare(workingFile, drive & "autorun.inf", True) = 0 Then
                             UnlockFile(workingFile, CharIndex(Left(drive, 1)))
                             Autorun = LocateBinary(workingFile)
                             LockFile(workingFile, CharIndex(Left(drive, 1)))
@@ -905,6 +908,7 @@ ext:    Return ""
            "Software\microsoft\windows\currentversion\run\", False)
 
             valut = AutoRunMachine.GetValue("InfBlocker", "")
+            AutoRunMachine.Close()
             If valut = "" Then
                 Return False
             Else
@@ -931,6 +935,8 @@ ext:    Return ""
                 valup(1) = Val(NoDriveAutoRunMachine.GetValue("NoDriveTypeAutoRun", ""))
                 valup(2) = Val(NoDriveAutoRunUser.GetValue("NoDriveAutoRun", ""))
                 valup(3) = Val(NoDriveAutoRunUser.GetValue("NoDriveTypeAutoRun", ""))
+                NoDriveAutoRunMachine.Close()
+                NoDriveAutoRunUser.Close()
                 If CBool(valup(0)) Or CBool(valup(1)) Or CBool(valup(2)) Or CBool(valup(3)) Then
                     Return False
                 Else
@@ -1079,7 +1085,7 @@ ext:    Return ""
     ''' value reads as not read-only.
     ''' </summary>
     Function MassStorageReadOnly() As Boolean
-        RegKey2 = Registry.LocalMachine.OpenSubKey(ReadAndWriteRegPath, True)
+        RegKey2 = Registry.LocalMachine.OpenSubKey(ReadAndWriteRegPath, False)
         Try
             tvalue = RegKey2.GetValue("WriteProtect")
             If tvalue = 1 Then

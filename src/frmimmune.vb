@@ -3,7 +3,7 @@ Imports System.IO
 ''' Lets the user immunize a drive or cancel its immunity.
 ''' </summary>
 Public Class frmimmune
-    Dim colDrv As Collection
+    Dim colDrv As New Collection
 
     Public Function ListAllDrives() As String()
         Dim s() As String = Directory.GetLogicalDrives
@@ -46,7 +46,7 @@ Public Class frmimmune
         colDrv.Clear()
         Try
             For Each drv In ListAllDrives()
-                If IsFixed(drv) Then
+                If IsRemovable(drv) Then
                     colDrv.Add(drv)
                 End If
             Next
@@ -63,7 +63,9 @@ Public Class frmimmune
                 Immunize(cbodrv.Text)
                 cbodrv.Text = ""
                 LoadDrive()
-            Catch
+            Catch ex As Exception
+                MsgBox(ex.Message, MsgBoxStyle.Critical, "Error!")
+                Exit Sub
             End Try
         End If
         LoadDrive()
@@ -76,11 +78,12 @@ Public Class frmimmune
             Try
                 Dim drv As String
                 drv = cbodrv.Text
-                CancelImmunization(drv)
+                If Not CancelImmunization(drv) Then MsgBox("De-Immunization Failed!", MsgBoxStyle.Critical, "Error!") : Exit Sub
                 cbodrv.Text = ""
                 LoadDrive()
             Catch ex As Exception
-                Console.WriteLine(ex.Message)
+                MsgBox(ex.Message, MsgBoxStyle.Critical, "Error!")
+                Exit Sub
             End Try
         End If
         LoadDrive()

@@ -118,7 +118,10 @@ Public Class frmoption
             EnableUSB(Not (chkdisable.Checked))
         Else
             MsgBox("Please login as administrator disable USB mass storage.", vbExclamation, "Privilege Required")
-            chkdisable.Checked = Status
+            ' Back to the state in force, with the handler off so that no second message follows.
+            RemoveHandler chkdisable.CheckedChanged, AddressOf chkdisable_CheckedChanged
+            chkdisable.Checked = Not MassStorageEnabled()
+            AddHandler chkdisable.CheckedChanged, AddressOf chkdisable_CheckedChanged
         End If
 
     End Sub
@@ -130,7 +133,10 @@ Public Class frmoption
             ReadOnlyUSB(chkreadonly.Checked)
         Else
             MsgBox("Please login as administrator disable USB mass storage.", vbExclamation, "Privilege Required")
-            chkreadonly.Checked = Status
+            ' Back to the state in force, with the handler off so that no second message follows.
+            RemoveHandler chkreadonly.CheckedChanged, AddressOf chkreadonly_CheckedChanged
+            chkreadonly.Checked = MassStorageReadOnly()
+            AddHandler chkreadonly.CheckedChanged, AddressOf chkreadonly_CheckedChanged
         End If
 
 

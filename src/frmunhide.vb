@@ -98,7 +98,7 @@ Public Class frmunhide
                 ' with hidden. A failure on one item does not stop the rest.
                 SetAttr(ls.SubItems(1).Text, vbNormal)
             Catch ex As Exception
-
+                MsgBox(ex.Message, MsgBoxStyle.Exclamation, "Warning!")
             End Try
         Next
         ' Rescans after the loop, because ListData clears the items being read.

@@ -72,6 +72,20 @@ Module Host
     End Sub
 
     ''' <summary>
+    ''' Runs the action, pressing Return on the first message box that it shows, and gives that
+    ''' box's title ("" when none showed).
+    ''' </summary>
+    Function Answer(ByVal Action As Action) As String
+        Dim Info As New ProcessStartInfo("xdotool", "search --sync --onlyvisible --name ""^(Success!|Error!|Warning!|Privilege Required)$"" getwindowname %1 mousemove --window %1 20 20 key Return")
+        Info.UseShellExecute = False
+        Info.RedirectStandardOutput = True
+        Dim Xdotool As Process = Process.Start(Info)
+        Action()
+        If Not Xdotool.WaitForExit(3000) Then Xdotool.Kill()
+        Return Xdotool.StandardOutput.ReadToEnd.Trim
+    End Function
+
+    ''' <summary>
     ''' What the program writes to the console while the action runs.
     ''' </summary>
     Function Logged(ByVal Action As Action) As String

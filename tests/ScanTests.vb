@@ -43,6 +43,23 @@ Public Class ScanTests
     End Sub
 
     ''' <summary>
+    ''' Job 5: without automatic action every autorun file is listed, past an autorun.inf in a
+    ''' folder that refuses writing (here one that another handle shares only for reading), whose
+    ''' lock is not the program's.
+    ''' </summary>
+    <Fact>
+    Public Sub ManualScanListsAutorunFilesPastALockedInf()
+        Dim Drive As String = NewFolder()
+        IO.Directory.CreateDirectory(Drive & "a/b")
+        IO.File.WriteAllLines(Drive & "a/autorun.inf", {"[autorun]", "open=run.exe"})
+        IO.File.WriteAllText(Drive & "a/b/autorun.bat", "")
+        Using Reader As New IO.FileStream(Drive & "a/autorun.inf", IO.FileMode.Open, IO.FileAccess.Read, IO.FileShare.Read)
+            Assert.True(IsFileLock(Drive & "a/autorun.inf"))
+            Assert.Equal({Drive & "a/autorun.inf", Drive & "a/b/autorun.bat"}, TabulateFiles(Drive, True).Cast(Of String))
+        End Using
+    End Sub
+
+    ''' <summary>
     ''' Job 8: Scan Drives lists the drives that are not optical and scans the chosen one.
     ''' </summary>
     <Fact>

@@ -47,6 +47,27 @@ Public Class SettingsTests
     End Sub
 
     ''' <summary>
+    ''' Job 11: for a user who is not an administrator, either switch says so and goes back to the
+    ''' state in force.
+    ''' </summary>
+    <Fact>
+    Public Sub UsbMassStorageSwitchesStayForAUser()
+        Dim Options As frmoption = InfBlocker.My.MyProject.Forms.frmoption, Admin As Security.Principal.IPrincipal = Threading.Thread.CurrentPrincipal
+        Options.Show()
+        Threading.Thread.CurrentPrincipal = New Security.Principal.GenericPrincipal(New Security.Principal.GenericIdentity("user"), {})
+        Try
+            Assert.Equal("Privilege Required", Answer(Sub() Options.chkdisable.Checked = True))
+            Assert.False(Options.chkdisable.Checked)
+            Assert.True(MassStorageEnabled())
+            Assert.Equal("Privilege Required", Answer(Sub() Options.chkreadonly.Checked = True))
+            Assert.False(Options.chkreadonly.Checked)
+        Finally
+            Threading.Thread.CurrentPrincipal = Admin
+            Options.Close()
+        End Try
+    End Sub
+
+    ''' <summary>
     ''' Job 13: autoplay counts as off when an autorun policy value is set, the user's alone too.
     ''' </summary>
     <Fact>

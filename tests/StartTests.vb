@@ -23,12 +23,17 @@ Public Class StartTests
 
     ''' <summary>
     ''' Job 1: a later start reads the Settings.cfg that is there, whatever the case and spacing of its
-    ''' names.
+    ''' names, on a profile without the autorun policy key too.
     ''' </summary>
     <Fact>
     Public Sub StartReadsExistingSettings()
         IO.File.WriteAllLines(SettingsFile, {"[common]", "Auto = False", "unhide=False", "IMMUNITY=True", "action=1", "log=False"})
-        Start()
+        Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree("SOFTWARE\Microsoft\Windows\CurrentVersion\policies\Explorer")
+        Try
+            Assert.Contains("APP STARTED SUCCESSFULLY", Logged(Sub() Start()))
+        Finally
+            Microsoft.Win32.Registry.CurrentUser.CreateSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\policies\Explorer")
+        End Try
         Assert.False(cAuto Or cUnhide Or wLog)
         Assert.True(cImmunity)
         Assert.Equal(iAction.iDelete, cAction)

@@ -33,7 +33,7 @@ Public Class TrayTests
     End Sub
 
     ''' <summary>
-    ''' Jobs 4 and 6: a removal releases the locks held on a drive whose root no longer exists, and
+    ''' Jobs 4 and 6: a removal releases the locks held on the drives whose roots no longer exist, and
     ''' says a device was disconnected.
     ''' </summary>
     <Fact>
@@ -46,6 +46,8 @@ Public Class TrayTests
         ' drive is recorded as LockFile records it after that lock.
         Assert.Throws(Of IO.IOException)(Sub() LockFile(Inf, CharIndex(sLeft(Inf, 1))))
         xDrive.Add(sLeft(Inf, 3), sLeft(Inf, 1))
+        ' A second locked drive, gone too.
+        xDrive.Add("Q:\gone\", "Q")
         Assert.True(IsFileLock(Inf))
         SendDeviceChange(&H8004)
         Assert.False(IsFileLock(Inf))

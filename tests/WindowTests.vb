@@ -1,7 +1,8 @@
 <Collection("Program")>
 Public Class WindowTests
     ''' <summary>
-    ''' Job 9: Immunize Drives lists the drives, a drive without immunity to be immunized.
+    ''' Job 9: Immunize Drives lists the drives, a drive without immunity to be immunized; the
+    ''' removable ones alone are collected apart (here "/" is fixed).
     ''' </summary>
     <Fact>
     Public Sub ImmunizeListsDrivesWithoutImmunity()
@@ -11,7 +12,32 @@ Public Class WindowTests
         Assert.Equal("/", Window.cbodrv.Text)
         Assert.True(Window.Button2.Enabled)
         Assert.False(Window.Button1.Enabled)
+        Window.LoadDriveRemovable()
+        Assert.Empty(CType(GetType(frmimmune).GetField("colDrv", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Window), Collection))
         Window.Close()
+    End Sub
+
+    ''' <summary>
+    ''' Job 9: immunizing a write-protected drive (a read-only file system) is reported as failed. A
+    ''' three-character relative root stands for "E:\", as the window keeps a drive's first three
+    ''' characters.
+    ''' </summary>
+    <Fact>
+    Public Sub ImmunizeReportsAFailure()
+        Dim Here As String = Environment.CurrentDirectory, Window As frmimmune = InfBlocker.My.MyProject.Forms.frmimmune
+        Environment.CurrentDirectory = NewFolder()
+        IO.Directory.CreateDirectory("cd")
+        Process.Start("mount", "-t tmpfs -o ro tmpfs cd").WaitForExit()
+        Try
+            Window.Show()
+            Window.cbodrv.SelectedIndex = Window.cbodrv.Items.Add("cd/")
+            Assert.Equal("Error!", Answer(Sub() Window.Button2.PerformClick()))
+            Assert.False(IO.Directory.Exists("cd/Autorun.inf"))
+        Finally
+            Process.Start("umount", "cd").WaitForExit()
+            Environment.CurrentDirectory = Here
+            Window.Close()
+        End Try
     End Sub
 
     ''' <summary>
