@@ -43,9 +43,9 @@ Public Class ScanTests
     End Sub
 
     ''' <summary>
-    ''' Job 5: without automatic action every autorun file is listed, past an autorun.inf in a
-    ''' folder that refuses writing (here one that another handle shares only for reading), whose
-    ''' lock is not the program's.
+    ''' Job 5: without automatic action every autorun file is listed, past an autorun.inf in a folder
+    ''' that cannot be opened for writing (here another handle shares it only for reading) and that
+    ''' the program has not locked.
     ''' </summary>
     <Fact>
     Public Sub ManualScanListsAutorunFilesPastALockedInf()
