@@ -522,7 +522,7 @@ Module Module1
                         Bin.Add(workingFile)
                         ' LocateBinary cannot read the root autorun.inf that LookAutorun holds, so
                         ' that lock is dropped for the read and taken again afterwards.
-                        If IsFileLock(workingFile) And String.Compare(workingFile, drive & "autorun.inf", True) = 0 Then
+                        If String.Compare(workingFile, drive & "autorun.inf", True) = 0 AndAlso IsFileLock(workingFile) Then
                             UnlockFile(workingFile, CharIndex(Left(drive, 1)))
                             Autorun = LocateBinary(workingFile)
                             LockFile(workingFile, CharIndex(Left(drive, 1)))
