@@ -76,7 +76,7 @@ Module Immunity
     ''' always 13 characters, which ValidSigFile relies on.
     ''' </summary>
     Function CreateRandomSequence() As String
-        Dim Alphabet(6) As String, Ch1 As Long, Ch2 As Long, Ch3 As Long, Ch4 As Long, Part5 As Long, Temp As String
+        Dim Alphabet(6) As String, Ch1 As Long, Ch2 As Long, Ch3 As Long, Ch4 As Long, Part5 As Long
         Alphabet(0) = "A"
         Alphabet(1) = "B"
         Alphabet(2) = "C"
@@ -89,8 +89,7 @@ Module Immunity
         Ch3 = (Int(Rnd() * 6))
         Ch4 = (Int(Rnd() * 6))
         Part5 = (Int(Rnd() * 100000000))
-        Temp = Alphabet(Ch1) & Alphabet(Ch2) & Alphabet(Ch3) & Alphabet(Ch4) & "-" & Format(Part5, "00000000")
-        CreateRandomSequence = Temp
+        CreateRandomSequence = Alphabet(Ch1) & Alphabet(Ch2) & Alphabet(Ch3) & Alphabet(Ch4) & "-" & Format(Part5, "00000000")
     End Function
     Function ValidSigFile(ByVal path As String) As Boolean
 

@@ -293,7 +293,7 @@ Module Module1
     End Sub
     Public Declare Auto Function RegisterWindowMessage Lib "user32.dll" _
     Alias "RegisterWindowMessage" (ByVal lpString As String) As UInteger
-    Public x1 As New SubclassHWND
+    Public MainWindowHook As New SubclassHWND
     ''' <summary>
     ''' Stays 0 until StopAutorun registers the message; DoAction compares incoming message IDs
     ''' against it.
@@ -323,9 +323,7 @@ Module Module1
     End Sub
     Public Function IsExecutable(ByVal path As String) As Boolean
 
-        Dim drv As String = Mid(path, 1, 1) & ":\"
         Dim uext As String = GetExtension(path)
-        Dim fname As String = Left(path, Len(path) - (GetExtensionLength(path) + 1))
 
         If uext = "exe" Then
             IsExecutable = True
@@ -407,13 +405,13 @@ Module Module1
     ''' an absent value reads as "0" and so counts too.
     ''' </summary>
     Public Function FirstRun() As Boolean
-        Dim NoDriveAutoRunMachine As RegistryKey = Registry.CurrentUser.OpenSubKey( _
+        Dim NoDriveAutoRunUser As RegistryKey = Registry.CurrentUser.OpenSubKey( _
         "SOFTWARE\Microsoft\Windows\CurrentVersion\Policies\Explorer", False)
         Dim valut As Object
-        If NoDriveAutoRunMachine Is Nothing Then Return True
+        If NoDriveAutoRunUser Is Nothing Then Return True
 
-        valut = NoDriveAutoRunMachine.GetValue("NoDriveTypeAutorun", "0")
-        NoDriveAutoRunMachine.Close()
+        valut = NoDriveAutoRunUser.GetValue("NoDriveTypeAutorun", "0")
+        NoDriveAutoRunUser.Close()
         If valut <> 255 Then
             Return True
         Else
@@ -726,20 +724,19 @@ ext:    Return ""
     ''' returns True; a visible match returns True only for a .lnk. Example: "E:\Docs\Report.exe"
     ''' searches "E:\" for "Report*".
     ''' </summary>
-    Public Function DuplicateFile(ByVal s1 As String) As Boolean
-        Dim wks As String, ff, x1 As String
-        wks = s1
-        x1 = sLeft(s1, 1) & ":\"
+    Public Function DuplicateFile(ByVal path As String) As Boolean
+        Dim baseName, root As String
+        root = sLeft(path, 1) & ":\"
         jLog("Look for duplicated filenames...")
-        ff = GetFileName(sLeft(s1, s1.Length - GetExtensionLength(s1) - 1))
-        For Each fi In My.Computer.FileSystem.GetFiles(x1, FileIO.SearchOption.SearchAllSubDirectories, ff & "*")
-            If LCase(fi) <> LCase(wks) Then
+        baseName = GetFileName(sLeft(path, path.Length - GetExtensionLength(path) - 1))
+        For Each fi In My.Computer.FileSystem.GetFiles(root, FileIO.SearchOption.SearchAllSubDirectories, baseName & "*")
+            If LCase(fi) <> LCase(path) Then
                 If Not IsExecutable(fi) Then
                     If HiddenData(fi) Then
                         xHidden.Add(fi)
                         Return True
                     Else
-                        If LCase(GetExtension(wks)) = "lnk" Then
+                        If LCase(GetExtension(path)) = "lnk" Then
                             Return True
                         Else
                             Return False
@@ -787,9 +784,9 @@ ext:    Return ""
     ''' InStr returns 0 when "://" is absent, and 0 compares equal to False.
     ''' </summary>
     Public Function IsURL(ByVal path As String) As Boolean
-        Dim poo As Long
-        poo = InStr(path, "://")
-        If poo <> False Then IsURL = True
+        Dim pos As Long
+        pos = InStr(path, "://")
+        If pos <> False Then IsURL = True
     End Function
     Public Sub UnhideFiles()
         If cUnhide = False Then Exit Sub
@@ -1018,10 +1015,7 @@ ext:    Return ""
         End If
     End Sub
     Public Function PictureToIcon(ByVal pic As Bitmap) As Icon
-        Dim p As Bitmap = pic
-        Dim c1 As IntPtr
-        c1 = p.GetHicon()
-        Return System.Drawing.Icon.FromHandle(c1)
+        Return System.Drawing.Icon.FromHandle(pic.GetHicon())
     End Function
     ''' <summary>
     ''' Once the log reaches 100000 bytes it is deleted and started afresh before this line is

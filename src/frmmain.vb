@@ -67,7 +67,7 @@ Public Class frmmain
         jLog("Attaching to Windows System...")
 
         ' Reading Handle creates the window handle even though the form stays hidden.
-        x1.AssignHandle(Me.Handle)
+        MainWindowHook.AssignHandle(Me.Handle)
         Me.Tray.Icon = Me.Icon
         ' These starting values match the menu defaults: Real Time Protection is checked and
         ' device notification is unchecked.
