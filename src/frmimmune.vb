@@ -6,8 +6,7 @@ Public Class frmimmune
     Dim colDrv As New Collection
 
     Public Function ListAllDrives() As String()
-        Dim s() As String = Directory.GetLogicalDrives
-        Return s
+        Return Directory.GetLogicalDrives
     End Function
 
     ''' <summary>
@@ -76,9 +75,7 @@ Public Class frmimmune
         If Not My.Computer.FileSystem.DirectoryExists(sLeft(cbodrv.Text, 3)) Then MsgBox("Media not exists", MsgBoxStyle.Exclamation, "Warning!") : Exit Sub
         If CheckForImmunity(cbodrv.Text) Then
             Try
-                Dim drv As String
-                drv = cbodrv.Text
-                If Not CancelImmunization(drv) Then MsgBox("De-Immunization Failed!", MsgBoxStyle.Critical, "Error!") : Exit Sub
+                If Not CancelImmunization(cbodrv.Text) Then MsgBox("De-Immunization Failed!", MsgBoxStyle.Critical, "Error!") : Exit Sub
                 cbodrv.Text = ""
                 LoadDrive()
             Catch ex As Exception

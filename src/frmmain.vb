@@ -12,7 +12,7 @@ Public Class frmmain
 
     End Sub
 
-    Private Sub Form1_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmmain_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         ' A second instance stops here with End, before settings load or anything is logged. End
         ' also skips FormClosed, so no session-end line is written.
@@ -138,7 +138,7 @@ Public Class frmmain
 
     End Sub
 
-    Private Sub VaccinateDrivesToolStripMenuItem_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles VaccinateDrivesToolStripMenuItem.Click
+    Private Sub VaccinateDrivesToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles VaccinateDrivesToolStripMenuItem.Click
         frmimmune.Show()
     End Sub
 

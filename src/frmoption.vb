@@ -112,8 +112,6 @@ Public Class frmoption
     End Sub
 
     Private Sub chkdisable_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkdisable.CheckedChanged
-        Dim Status As Boolean = chkdisable.Checked
-
         If IsAdmin() Then
             EnableUSB(Not (chkdisable.Checked))
         Else
@@ -127,8 +125,6 @@ Public Class frmoption
     End Sub
 
     Private Sub chkreadonly_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkreadonly.CheckedChanged
-        Dim Status As Boolean = chkreadonly.Checked
-
         If IsAdmin() Then
             ReadOnlyUSB(chkreadonly.Checked)
         Else

@@ -15,7 +15,7 @@ Public Class frmunhide
         EnableMenu()
     End Sub
 
-    Private Sub Form5_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmunhide_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.LoadDrive()
         DisableMenu()
         SetIcon(Me)
@@ -27,8 +27,7 @@ Public Class frmunhide
     ''' </summary>
     Sub LoadDrive()
         Dim str As String
-        Dim i As String() = Me.ListAllDrives()
-        For Each str In i
+        For Each str In Me.ListAllDrives()
             If IsOptical(str) = False Then
                 Me.cbodrv.Items.Add(str)
             End If
@@ -37,8 +36,7 @@ Public Class frmunhide
     End Sub
 
     Function ListAllDrives() As String()
-        Dim driveletters As String() = IO.Directory.GetLogicalDrives
-        Return driveletters
+        Return IO.Directory.GetLogicalDrives
     End Function
 
     ''' <summary>
